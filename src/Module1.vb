@@ -31,15 +31,13 @@ Start:  Console.WriteLine("Please input your first number.")
             Num2 = Console.ReadLine
         End While
 
-        Dim answer As Integer
+        Dim answer As Double
 
         If OperT = "+" Then
             answer = FNum + SNum
         ElseIf OperT = "-" Then
             answer = FNum - SNum
         ElseIf OperT = "/" Then
-            ' / is floating-point division in VB, and storing it in an Integer rounds half to
-            ' even: 7 / 2 = 3.5 gives 4, 5 / 2 = 2.5 gives 2.
             answer = FNum / SNum
         ElseIf OperT = "*" Then
             answer = FNum * SNum
