@@ -34,13 +34,13 @@ Start:  Console.WriteLine("Please input your first number.")
         Dim answer As Double
 
         If OperT = "+" Then
-            answer = FNum + SNum
+            answer = CDbl(FNum) + SNum
         ElseIf OperT = "-" Then
-            answer = FNum - SNum
+            answer = CDbl(FNum) - SNum
         ElseIf OperT = "/" Then
             answer = FNum / SNum
         ElseIf OperT = "*" Then
-            answer = FNum * SNum
+            answer = CDbl(FNum) * SNum
         End If
 
         Console.WriteLine(FNum & OperT & SNum & "=" & answer)

@@ -24,6 +24,9 @@ Public Class CalculatorTests
     <InlineData("9", "-", "12", "9-12=-3")>
     <InlineData("6", "*", "7", "6*7=42")>
     <InlineData("7", "/", "2", "7/2=3.5")>
+    <InlineData("7", "/", "0", "7/0=Infinity")>
+    <InlineData("123456", "*", "654321", "123456*654321=80779853376")>
+    <InlineData("2000000000", "+", "2000000000", "2000000000+2000000000=4000000000")>
     Public Sub CalculatesEachOperation(first As String, oper As String, second As String, expected As String)
         Dim output = Run(first, oper, second, "")
         Assert.Contains(Environment.NewLine & expected & Environment.NewLine, output)
