@@ -6,6 +6,7 @@ Start:  Console.WriteLine("Please input your first number.")
         Dim FNum As Integer
         ' TryParse fails on decimals and on values outside the Int32 range.
         While Int32.TryParse(Num1, FNum) = False
+            If Num1 Is Nothing Then Exit Sub
             Beep()
             Console.WriteLine("ERROR! Please input a number.")
             Num1 = Console.ReadLine
@@ -18,6 +19,7 @@ Start:  Console.WriteLine("Please input your first number.")
         Dim OperT As String = Left(Oper, 1)
 
         Do Until OperT = "+" Or OperT = "-" Or OperT = "/" Or OperT = "*"
+            If Oper Is Nothing Then Exit Sub
             Console.WriteLine("Error! Please enter an arithmetic operation")
             Oper = Console.ReadLine
             OperT = Left(Oper, 1)
@@ -27,6 +29,7 @@ Start:  Console.WriteLine("Please input your first number.")
         Dim Num2 As String = Console.ReadLine
         Dim SNum As Integer
         While Int32.TryParse(Num2, SNum) = False
+            If Num2 Is Nothing Then Exit Sub
             Console.WriteLine("ERROR! Please input a number.")
             Num2 = Console.ReadLine
         End While
@@ -48,7 +51,7 @@ Start:  Console.WriteLine("Please input your first number.")
         Console.WriteLine("Press R to do another calculation. Press Enter to terminate.")
         Dim Ans As String = Console.ReadLine
         ' Upper-casing lets "r" repeat too.
-        Ans = Ans.ToUpper
+        Ans = UCase(Ans)
         If Ans = "R" Then
             GoTo Start
         ElseIf Ans = " " Then
